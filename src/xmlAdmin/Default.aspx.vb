@@ -21,7 +21,7 @@ Partial Public Class [Default]
             Session("user") = userName
             Response.Redirect("Welcome.aspx")
         Else
-            alertMsg1 = "User or Password Is Wrong!"
+            alertMsg1 = "alert('User or Password Is Wrong!');"
             Me.Page.ClientScript.RegisterClientScriptBlock(Me.Page.GetType(), "_falseAlert", alertMsg1, True)
         End If
     End Sub
