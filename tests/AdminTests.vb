@@ -9,11 +9,6 @@ Public Class AdminTests
         browser = New Browser(site.Port)
     End Sub
 
-    Private Function Login(user As String, psw As String) As String
-        Return browser.Post("xmlAdmin/Default.aspx", browser.Get("xmlAdmin/Default.aspx"),
-                            New Dictionary(Of String, String) From {{"txtUserName", user}, {"txtPsw", psw}}, "btnLog")
-    End Function
-
     <Fact>
     Public Sub HomePageOpens()
         Assert.Contains("href=""xmlAdmin/Default.aspx""", browser.Get("Default.aspx"))
@@ -21,7 +16,7 @@ Public Class AdminTests
 
     <Fact>
     Public Sub RightLoginGoesToWelcomeWithTheMenu()
-        Dim html = Login("admin", "admin")
+        Dim html = browser.Login("admin", "admin")
         Assert.Equal("/xmlAdmin/Welcome.aspx", browser.Url)
         For Each page In {"Welcome", "AddPhrase", "ViewPhrase", "ChangePassword"}
             Assert.Contains("href=""" & page & ".aspx""", html)
@@ -30,7 +25,7 @@ Public Class AdminTests
 
     <Fact>
     Public Sub WrongLoginShowsTheAlert()
-        Assert.Contains("alert('User or Password Is Wrong!');", Login("admin", "wrong"))
+        Assert.Contains("alert('User or Password Is Wrong!');", browser.Login("admin", "wrong"))
         Assert.Equal("/xmlAdmin/Default.aspx", browser.Url)
     End Sub
 
@@ -38,24 +33,28 @@ Public Class AdminTests
     Public Sub AdminPagesWithoutASessionSendTheVisitorAway()
         browser.Get("xmlAdmin/ChangePassword.aspx")
         Assert.Equal("/xmlAdmin/Default.aspx", browser.Url)
+        browser.Get("xmlAdmin/AddPhrase.aspx")
+        Assert.Equal("/Default.aspx", browser.Url)
+        browser.Get("xmlAdmin/ViewPhrase.aspx")
+        Assert.Equal("/Default.aspx", browser.Url)
     End Sub
 
     <Fact>
     Public Sub ChangePasswordWritesUserXmlAndTheLoginTakesIt()
-        Login("admin", "admin")
+        browser.Login("admin", "admin")
         Dim page = browser.Get("xmlAdmin/ChangePassword.aspx")
         Assert.Matches("RequiredFieldValidatorUserName.controltovalidate = ""\w+txtUserName""", page)
         Assert.Matches("CompareValidator1.controltocompare = ""\w+txtPsw""", page)
-        Dim fields As New Dictionary(Of String, String) From {{"txtUserName", "boss"}, {"txtPsw", "s3cret"}, {"txtConfrim", "s3cret"}}
+        Dim fields = Browser.Fields("txtUserName", "boss", "txtPsw", "s3cret", "txtConfrim", "s3cret")
         Dim html = browser.Post("xmlAdmin/ChangePassword.aspx", page, fields, "btnCanle1")
         Assert.Contains("username=""admin"" psw=""admin""", site.Data("xmlAdmin/xml/user.xml"))
         Assert.DoesNotContain("value=""boss""", html)
         html = browser.Post("xmlAdmin/ChangePassword.aspx", html, fields, "btnEdit")
         Assert.Contains("_labInfo""", html)
         Assert.Contains("username=""boss"" psw=""s3cret""", site.Data("xmlAdmin/xml/user.xml"))
-        Login("admin", "admin")
+        browser.Login("admin", "admin")
         Assert.Equal("/xmlAdmin/Default.aspx", browser.Url)
-        Login("boss", "s3cret")
+        browser.Login("boss", "s3cret")
         Assert.Equal("/xmlAdmin/Welcome.aspx", browser.Url)
     End Sub
 
@@ -63,6 +62,6 @@ Public Class AdminTests
     Public Sub TestPageShowsTheStoredTextAndKeepsWhatWasTyped()
         Dim html = browser.Get("xmlAdmin/test.aspx")
         Assert.Contains("value=""BrareRa test text""", html)
-        Assert.Contains("value=""typed here""", browser.Post("xmlAdmin/test.aspx", html, New Dictionary(Of String, String) From {{"TextBox1", "typed here"}}))
+        Assert.Contains("value=""typed here""", browser.Post("xmlAdmin/test.aspx", html, Browser.Fields("TextBox1", "typed here")))
     End Sub
 End Class

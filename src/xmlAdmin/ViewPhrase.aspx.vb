@@ -77,7 +77,7 @@ Partial Public Class ViewPhrase
         End If
         Dim editLanague As DropDownList = DirectCast(gvPhrase.Rows(e.NewEditIndex).Cells(5).FindControl("editLanague"), DropDownList)
         For Each item As ListItem In editLanague.Items
-            If item.Text = language Then
+            If item.Value = language Then
                 item.Selected = True
             End If
         Next
@@ -267,17 +267,17 @@ Partial Public Class ViewPhrase
     Protected Sub go_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         If txtPageNumber.Text.Length = 0 Then
             Dim alertStr As String = "<script language='javascript'>alert('GoTo Page Number Is Empty!')</script>"
-            Me.Page.ClientScript.RegisterClientScriptBlock(Me.Page.GetType(), "_go", alertStr, True)
+            Me.Page.ClientScript.RegisterClientScriptBlock(Me.Page.GetType(), "_go", alertStr, False)
         Else
             Dim pageRegex As Regex = New Regex("^[1-9]\d*$")
 
             If Not pageRegex.IsMatch(txtPageNumber.Text) Then
                 Dim alertStr As String = "<script language='javascript'>alert('Page Number Is Not Integers!')</script>"
-                Me.Page.ClientScript.RegisterClientScriptBlock(Me.Page.GetType(), "_go1", alertStr, True)
+                Me.Page.ClientScript.RegisterClientScriptBlock(Me.Page.GetType(), "_go1", alertStr, False)
             Else
                 If Convert.ToInt32(txtPageNumber.Text) > gvPhrase.PageCount OrElse Convert.ToInt32(txtPageNumber.Text) = 0 Then
                     Dim alertStr As String = "<script language='javascript'>alert('Page Not Found!')</script>"
-                    Me.Page.ClientScript.RegisterClientScriptBlock(Me.Page.GetType(), "_go2", alertStr, True)
+                    Me.Page.ClientScript.RegisterClientScriptBlock(Me.Page.GetType(), "_go2", alertStr, False)
                 Else
                     gvPhrase.PageIndex = Convert.ToInt32(txtPageNumber.Text) - 1
                     If ViewState("search") Is Nothing Then
