@@ -34,10 +34,9 @@ http {
 }
 CONF
 
-fastcgi-mono-server4 /applications=/:"$root" /socket=tcp:127.0.0.1:$fcgi &
-mono_pid=$!
-trap 'kill $mono_pid 2>/dev/null; rm -rf "$tmp"' EXIT
+trap 'kill $(jobs -p) 2>/dev/null; rm -rf "$tmp"' EXIT
 trap 'exit 0' INT TERM
-echo "BrareRa on http://127.0.0.1:$port/ (admin login: http://127.0.0.1:$port/xmlAdmin/Default.aspx)"
+fastcgi-mono-server4 /applications=/:"$root" /socket=tcp:127.0.0.1:$fcgi &
 nginx -c "$tmp/nginx.conf" &
-wait $!
+echo "BrareRa on http://127.0.0.1:$port/ (admin login: http://127.0.0.1:$port/xmlAdmin/Default.aspx)"
+wait -n

@@ -1,12 +1,9 @@
 <Collection("site")>
 Public Class AdminTests
-    Private ReadOnly site As Site
-    Private ReadOnly browser As Browser
+    Inherits SiteTests
 
     Public Sub New(site As Site)
-        Me.site = site
-        site.Reset()
-        browser = New Browser(site.Port)
+        MyBase.New(site)
     End Sub
 
     <Fact>

@@ -2,14 +2,12 @@ Imports System.Xml.Linq
 
 <Collection("site")>
 Public Class PhraseTests
+    Inherits SiteTests
+
     Private Const View As String = "xmlAdmin/ViewPhrase.aspx"
-    Private ReadOnly site As Site
-    Private ReadOnly browser As Browser
 
     Public Sub New(site As Site)
-        Me.site = site
-        site.Reset()
-        browser = New Browser(site.Port)
+        MyBase.New(site)
         browser.Login("admin", "admin")
     End Sub
 

@@ -63,3 +63,15 @@ End Class
 Public Class SiteCollection
     Implements ICollectionFixture(Of Site)
 End Class
+
+''' <summary>A test class on the site: its data reset to src/'s, and a browser of its own.</summary>
+Public MustInherit Class SiteTests
+    Protected ReadOnly site As Site
+    Protected ReadOnly browser As Browser
+
+    Protected Sub New(site As Site)
+        Me.site = site
+        site.Reset()
+        browser = New Browser(site.Port)
+    End Sub
+End Class
