@@ -31,9 +31,14 @@ Public Class PhraseTests
         Return Regex.Matches(html, "<td>(\d+)</td><td><span id=""\w+_edit1_\d+"">(.*?)</span>").Select(Function(m) m.Groups(1).Value & " " & m.Groups(2).Value).ToList()
     End Function
 
-    Private Shared Function Enabled(html As String, link As String) As Boolean
-        Return Regex.IsMatch(html, "id=""\w+_" & link & """ href=")
+    ''' <summary>Whether First, Prev, Next and Last are enabled (links with an href).</summary>
+    Private Shared Function Enabled(html As String) As Boolean()
+        Return {"LBtfir", "LBtpre", "LBtnex", "LBtlast"}.Select(Function(l) Regex.IsMatch(html, "id=""\w+_" & l & """ href=")).ToArray()
     End Function
+
+    Private Sub SeedThreePages()
+        Seed(Enumerable.Range(1, 23).Select(Function(i) {"p" & i, "n", "0", "a.org", "en"}).ToArray())
+    End Sub
 
     <Fact>
     Public Sub AddAppendsPhrasesWithTheNextId()
@@ -99,16 +104,16 @@ Public Class PhraseTests
 
     <Fact>
     Public Sub PagerLinksMoveAndSetTheirStates()
-        Seed(Enumerable.Range(1, 23).Select(Function(i) {"p" & i, "n", "0", "a.org", "en"}).ToArray())
+        SeedThreePages()
         Dim html = browser.Get(View)
         Assert.Equal("1 p1", Rows(html)(0))
-        Assert.Equal({False, False, True, True}, {"LBtfir", "LBtpre", "LBtnex", "LBtlast"}.Select(Function(l) Enabled(html, l)))
+        Assert.Equal({False, False, True, True}, Enabled(html))
         html = browser.Click(View, html, "Next")
         Assert.Equal("11 p11", Rows(html)(0))
-        Assert.Equal({True, True, True, True}, {"LBtfir", "LBtpre", "LBtnex", "LBtlast"}.Select(Function(l) Enabled(html, l)))
+        Assert.Equal({True, True, True, True}, Enabled(html))
         html = browser.Click(View, html, "Last")
         Assert.Equal({"21 p21", "22 p22", "23 p23"}, Rows(html))
-        Assert.Equal({True, True, False, False}, {"LBtfir", "LBtpre", "LBtnex", "LBtlast"}.Select(Function(l) Enabled(html, l)))
+        Assert.Equal({True, True, False, False}, Enabled(html))
         html = browser.Click(View, html, "Prev")
         Assert.Equal("11 p11", Rows(html)(0))
         html = browser.Click(View, html, "First")
@@ -117,7 +122,7 @@ Public Class PhraseTests
 
     <Fact>
     Public Sub GoToPageMovesOrShowsItsAlert()
-        Seed(Enumerable.Range(1, 23).Select(Function(i) {"p" & i, "n", "0", "a.org", "en"}).ToArray())
+        SeedThreePages()
         Dim html = browser.Post(View, browser.Get(View), Browser.Fields("txtPageNumber", "3"), "go")
         Assert.Equal("21 p21", Rows(html)(0))
         For Each c In {({"", "GoTo Page Number Is Empty!"}), ({"abc", "Page Number Is Not Integers!"}), ({"4", "Page Not Found!"})}
