@@ -60,7 +60,7 @@ Partial Public Class AddPhrase
             Dim xOldphrase As XmlElement = xmlDoc.CreateElement("oldphrase")
             xValue = txtOldPhrase.Text
             xValue = xValue.Trim()
-            Dim xOldCdata As XmlCDataSection = xmlDoc.CreateCDataSection(Replace(xValue, "<!\[cdata\[", ""))
+            Dim xOldCdata As XmlCDataSection = xmlDoc.CreateCDataSection(Replace(xValue, "\]\]\>", ""))
             xOldphrase.AppendChild(xOldCdata)
             xp.AppendChild(xOldphrase)
 

@@ -155,7 +155,7 @@ Partial Public Class ViewPhrase
         For Each xn As XmlNode In xnL
             If Not xn.SelectSingleNode("id").InnerText = id Then Continue For
             xn.SelectSingleNode("oldphrase").FirstChild.InnerText = Replace(txt1, "\]\]\>", "")   ''限定能修改数据库自动生成CDATA
-            xn.SelectSingleNode("newphrase").FirstChild.InnerText = txt2
+            xn.SelectSingleNode("newphrase").FirstChild.InnerText = Replace(txt2, "\]\]\>", "")
             xn.SelectSingleNode("is_sure").InnerText = Is_Sure
             xn.SelectSingleNode("url").InnerText = url
             xn.SelectSingleNode("language").InnerText = language
@@ -241,7 +241,7 @@ Partial Public Class ViewPhrase
         End If
     End Sub
     Public Sub SetNavState()
-        If gvPhrase.PageCount = 1 Then '只有一页
+        If gvPhrase.PageCount <= 1 Then '只有一页或没有数据
             LBtfir.Enabled = False
             LBtpre.Enabled = False
             LBtnex.Enabled = False
@@ -275,7 +275,7 @@ Partial Public Class ViewPhrase
                 Dim alertStr As String = "<script language='javascript'>alert('Page Number Is Not Integers!')</script>"
                 Me.Page.ClientScript.RegisterClientScriptBlock(Me.Page.GetType(), "_go1", alertStr, False)
             Else
-                If Convert.ToInt32(txtPageNumber.Text) > gvPhrase.PageCount OrElse Convert.ToInt32(txtPageNumber.Text) = 0 Then
+                If txtPageNumber.Text.Length > 9 OrElse Convert.ToInt32(txtPageNumber.Text) > gvPhrase.PageCount OrElse Convert.ToInt32(txtPageNumber.Text) = 0 Then
                     Dim alertStr As String = "<script language='javascript'>alert('Page Not Found!')</script>"
                     Me.Page.ClientScript.RegisterClientScriptBlock(Me.Page.GetType(), "_go2", alertStr, False)
                 Else
