@@ -23,7 +23,6 @@ Partial Public Class ViewPhrase
         Dim xmlDS As DataSet = xmlDD.DataSet
         xmlDS.ReadXml(PhrasePath)
         If Not xmlDS Is Nothing AndAlso xmlDS.Tables.Count > 0 Then
-            Dim xmlDT As DataTable = xmlDS.Tables(0)
             gvPhrase.DataSource = xmlDS.Tables(0)
             gvPhrase.DataBind()
             SetNavState()
@@ -88,13 +87,12 @@ Partial Public Class ViewPhrase
     End Sub
 
     Protected Sub gvPhrase_RowDataBound(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewRowEventArgs)
-        Dim Databound As String
         If e.Row.RowType = DataControlRowType.DataRow Then
             If e.Row.RowIndex <> gvPhrase.EditIndex Then
-                Databound = Server.MapPath("../xml/lang.xml")
+                Dim lanPath As String = Server.MapPath("../xml/lang.xml")
                 Dim xmD As New XmlDataDocument()
                 Dim xds As DataSet = xmD.DataSet
-                xds.ReadXml(Databound)
+                xds.ReadXml(lanPath)
                 Dim drr As DataRow() = xds.Tables(0).Select("code='" + DirectCast(e.Row.Cells(5).FindControl("Label3"), Label).Text + "'")
                 DirectCast(e.Row.Cells(5).FindControl("Label4"), Label).Text = drr(0)(1).ToString()
                 Dim isSure As CheckBox = DirectCast(e.Row.Cells(3).FindControl("Is_Sure"), CheckBox)
@@ -103,18 +101,18 @@ Partial Public Class ViewPhrase
                 End If
                 isSure.Enabled = False
                 e.Row.Cells(0).Text = Convert.ToString(e.Row.RowIndex + gvPhrase.PageIndex * gvPhrase.PageSize + 1)
-                DirectCast(e.Row.Cells(1).FindControl("edit1"), Label).Text = ReplaceDate(DirectCast(e.Row.Cells(1).FindControl("edit1"), Label).Text)
-                DirectCast(e.Row.Cells(2).FindControl("edit2"), Label).Text = ReplaceDate(DirectCast(e.Row.Cells(2).FindControl("edit2"), Label).Text)
+                DirectCast(e.Row.Cells(1).FindControl("edit1"), Label).Text = EscapeAngleBrackets(DirectCast(e.Row.Cells(1).FindControl("edit1"), Label).Text)
+                DirectCast(e.Row.Cells(2).FindControl("edit2"), Label).Text = EscapeAngleBrackets(DirectCast(e.Row.Cells(2).FindControl("edit2"), Label).Text)
             Else
-                Databound = Server.MapPath("../xml/lang.xml")
+                Dim lanPath As String = Server.MapPath("../xml/lang.xml")
                 Dim xmD As New XmlDataDocument()
                 Dim xds As DataSet = xmD.DataSet
-                xds.ReadXml(Databound)
+                xds.ReadXml(lanPath)
 
                 Dim editLanague As DropDownList = DirectCast(e.Row.Cells(5).FindControl("editLanague"), DropDownList)
                 editLanague.DataSource = xds.Tables(0)
-                editLanague.DataTextField = xds.Tables(0).Columns(1).ColumnName.ToString()
-                editLanague.DataValueField = xds.Tables(0).Columns(0).ColumnName.ToString()
+                editLanague.DataTextField = xds.Tables(0).Columns(1).ColumnName
+                editLanague.DataValueField = xds.Tables(0).Columns(0).ColumnName
                 editLanague.DataBind()
                 Dim isSure As CheckBox = DirectCast(e.Row.Cells(3).FindControl("editIs_Sure"), CheckBox)
                 If e.Row.Cells(6).Text = "1" Then
@@ -136,9 +134,7 @@ Partial Public Class ViewPhrase
             Is_Sure = "1"
         End If
         Dim url As String
-        Dim url1 As String
-        url1 = DirectCast(gvPhrase.Rows(e.RowIndex).Cells(4).FindControl("edit4"), TextBox).Text
-        url = url1.Split("?"c)(0)
+        url = DirectCast(gvPhrase.Rows(e.RowIndex).Cells(4).FindControl("edit4"), TextBox).Text.Split("?"c)(0)
         url = url.ToLower()
         url = url.Replace("http://", "")
         url = url.Replace("https://", "")
@@ -215,24 +211,18 @@ Partial Public Class ViewPhrase
         End If
     End Sub
     Public Sub PagerButtonClick(ByVal sender As Object, ByVal e As EventArgs)
-        Dim arg As String = DirectCast(sender, LinkButton).CommandArgument.ToString()
+        Dim arg As String = DirectCast(sender, LinkButton).CommandArgument
         Select Case arg
             Case "Next"
                 If gvPhrase.PageIndex >= gvPhrase.PageCount - 1 Then Exit Select
                 gvPhrase.PageIndex += 1
-                Exit Select
             Case "Prev"
                 If gvPhrase.PageIndex <= 0 Then Exit Select
                 gvPhrase.PageIndex -= 1
-                Exit Select
             Case "Last"
                 gvPhrase.PageIndex = gvPhrase.PageCount - 1
-                Exit Select
             Case "First"
                 gvPhrase.PageIndex = 0
-                Exit Select
-            Case Else
-                Exit Select
         End Select
         If ViewState("search") Is Nothing Then
             PhraseBind()
@@ -299,7 +289,7 @@ Partial Public Class ViewPhrase
         Return strContent
     End Function
     ''''转换 "<"">"
-    Public Function ReplaceDate(ByVal strContent As String) As String
+    Public Function EscapeAngleBrackets(ByVal strContent As String) As String
         If Not (strContent.IndexOf("<") < 0 AndAlso strContent.IndexOf(">") < 0) Then
             strContent = strContent.Replace("<", "&lt;").Replace(">", "&gt;")
         End If
