@@ -26,15 +26,12 @@ Partial Public Class AddPhrase
         Dim xmlDS As DataSet = xmlDD.DataSet
 
         xmlDS.ReadXml(lanPath)
-        Dim i As Integer = 0
-        For Each xDrr As DataRow In xmlDS.Tables(0).Rows
-            Dim xDr As DataRow = xmlDS.Tables(0).Rows(i)
+        For Each xDr As DataRow In xmlDS.Tables(0).Rows
             ltlLanguage.Text = ltlLanguage.Text & xDr("catagory").ToString & "<select id=""code"" runat=""server"" class=""langcss"" name=""" & xDr("code").ToString & """>"
-            i = i + 1
         Next
         lstLanguage.DataSource = xmlDS.Tables(0)
-        lstLanguage.DataTextField = xmlDS.Tables(0).Columns(1).ColumnName.ToString()
-        lstLanguage.DataValueField = xmlDS.Tables(0).Columns(0).ColumnName.ToString()
+        lstLanguage.DataTextField = xmlDS.Tables(0).Columns(1).ColumnName
+        lstLanguage.DataValueField = xmlDS.Tables(0).Columns(0).ColumnName
         lstLanguage.DataBind()
     End Sub
 
