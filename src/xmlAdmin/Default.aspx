@@ -8,7 +8,7 @@
         <table>
             <tr><td>User name:</td><td><asp:TextBox ID="txtUserName" runat="server" /></td></tr>
             <tr><td>Password:</td><td><asp:TextBox ID="txtPsw" runat="server" TextMode="Password" /></td></tr>
-            <tr><td></td><td><asp:Button ID="btnLog" runat="server" Text="Login" OnClick="Button1_Click" /></td></tr>
+            <tr><td></td><td><asp:Button ID="btnLog" runat="server" Text="Login" OnClick="btnLog_Click" /></td></tr>
         </table>
     </form>
 </body>

@@ -8,12 +8,12 @@ Partial Public Class [Default]
 
     End Sub
 
-    Protected Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim userName, psw, alertMsg1 As String
+    Protected Sub btnLog_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim userName, psw, alertMsg As String
         Dim XmlDoc As New XmlDocument()
         XmlDoc.XmlResolver = Nothing
         XmlDoc.Load(Server.MapPath("xml/user.xml"))
-        Dim node As XmlNode = XmlDoc.SelectSingleNode(("admins/user"))
+        Dim node As XmlNode = XmlDoc.SelectSingleNode("admins/user")
         userName = node.Attributes("username").Value
         psw = node.Attributes("psw").Value
 
@@ -21,8 +21,8 @@ Partial Public Class [Default]
             Session("user") = userName
             Response.Redirect("Welcome.aspx")
         Else
-            alertMsg1 = "alert('User or Password Is Wrong!');"
-            Me.Page.ClientScript.RegisterClientScriptBlock(Me.Page.GetType(), "_falseAlert", alertMsg1, True)
+            alertMsg = "alert('User or Password Is Wrong!');"
+            Me.Page.ClientScript.RegisterClientScriptBlock(Me.Page.GetType(), "_falseAlert", alertMsg, True)
         End If
     End Sub
 End Class
