@@ -44,13 +44,13 @@ Public Class ChangePassword
                 If xnAttr.Item(i).Name = PageConst.PAGE_ADMIN_USER_NAME Then
                     xnAttr.Item(i).InnerText = preUserName
                 End If
-                If xnAttr.Item(i).Name = PageConst.PAGE_ADMIN_USER_PRE Then
+                If xnAttr.Item(i).Name = PageConst.PAGE_ADMIN_USER_PSW Then
                     xnAttr.Item(i).Value = prePsw
                 End If
 
             Next
 
-            xmlDoc.Save(Server.MapPath(PageConst.PAGE_ADMIN_PATH_KEY))
+            xmlDoc.Save(Server.MapPath(PageConst.PAGE_ADMIN_PATH))
         Catch xe As XmlException
             Throw xe
         End Try
